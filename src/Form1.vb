@@ -154,7 +154,7 @@ Public Class Form1
 
         table.Indent = 60
 
-        table.StyleId = BuiltInStyleNames.EndnoteReferenceStyleId
+        table.StyleId = BuiltInStyleNames.TableGridStyleId
 
         section.Blocks.Add(table)
 

@@ -7,6 +7,7 @@ Imports DocumentFormat.OpenXml.Packaging
 Imports Telerik.Windows.Documents.Flow.Model
 Imports Telerik.Windows.Documents.Flow.Model.Lists
 Imports Telerik.Windows.Documents.Flow.Model.Shapes
+Imports Telerik.Windows.Documents.Flow.Model.Styles
 Imports A = DocumentFormat.OpenXml.Drawing
 Imports Pic = DocumentFormat.OpenXml.Drawing.Pictures
 Imports W = DocumentFormat.OpenXml.Wordprocessing
@@ -24,6 +25,11 @@ Namespace Telerik.Windows.Documents.Flow.FormatProviders.Docx
                 main.AddNewPart(Of NumberingDefinitionsPart)().Numbering = New W.Numbering(
                     document.Lists.Select(Of OpenXmlElement)(AddressOf ToAbstractNum).Concat(document.Lists.Select(
                         Function(list) New W.NumberingInstance(New W.AbstractNumId With {.Val = list.Id}) With {.NumberID = list.Id})))
+                ' The built-in table style that a table can name: single lines around and between its cells.
+                main.AddNewPart(Of StyleDefinitionsPart)().Styles = New W.Styles(New W.Style(New W.StyleName With {.Val = "Table Grid"},
+                    New W.StyleTableProperties(New W.TableBorders(Border(Of W.TopBorder)(), Border(Of W.LeftBorder)(), Border(Of W.BottomBorder)(),
+                        Border(Of W.RightBorder)(), Border(Of W.InsideHorizontalBorder)(), Border(Of W.InsideVerticalBorder)()))) With {
+                    .Type = W.StyleValues.Table, .StyleId = BuiltInStyleNames.TableGridStyleId})
                 Dim body As New W.Body()
                 For Each section In document.Sections
                     body.Append(section.Blocks.Select(Function(block) ToBlock(block, main)))
@@ -38,6 +44,10 @@ Namespace Telerik.Windows.Documents.Flow.FormatProviders.Docx
 
         Private Shared Function Twips(pixels As Double) As Integer
             Return CInt(pixels * 15)
+        End Function
+
+        Private Shared Function Border(Of T As {W.BorderType, New})() As T
+            Return New T With {.Val = W.BorderValues.Single, .Size = 4UI}
         End Function
 
         Private Shared Function Parse(Of T)(value As Object) As T

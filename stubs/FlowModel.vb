@@ -215,7 +215,7 @@ Namespace Telerik.Windows.Documents.Flow.Model.Styles
     End Enum
 
     Public Class BuiltInStyleNames
-        Public Const EndnoteReferenceStyleId As String = "EndnoteReference"
+        Public Const TableGridStyleId As String = "TableGrid"
     End Class
 
     Public Class ThemableColor
