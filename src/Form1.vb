@@ -16,14 +16,14 @@ Public Class Form1
 
     'Data for table in document --------------------------------------
 
-    Private desripionPart1 As String =
+    Private descriptionPart1 As String =
         "Telerik is currently seeking a detail oriented Technical Support Officer to join our "
 
     ''' <summary>
     ''' The leading space keeps this text apart from the link text, as the trailing space in the
     ''' first part does on the other side.
     ''' </summary>
-    Private desripionPart2 As String =
+    Private descriptionPart2 As String =
         " team in Sofia, Bulgaria. The Technical Support Officer will communicate " +
         "directly with customers as well as serve as a technical resource for members of the sales team " +
         "by addressing client’s complex technical inquiries." +
@@ -182,13 +182,13 @@ Public Class Form1
         descriptionPar.ListLevel = 1
 
         Dim paragraph2 As Paragraph = section.Blocks.AddParagraph()
-        Dim origPart As Object = paragraph2.Inlines.AddRun(desripionPart1)
+        Dim origPart As Object = paragraph2.Inlines.AddRun(descriptionPart1)
         ' The editor inserts at its own position, so it is moved to the end of the first run
         ' before the hyperlink goes in. The second part must be added after this insert; added
         ' earlier, it would land before the link.
         flowDocumentEditor.MoveToInlineEnd(origPart)
         flowDocumentEditor.InsertHyperlink("Sitefinity CMS", "http://www.sitefinity.com/", False, "Sitefinity official site")
-        paragraph2.Inlines.AddRun(desripionPart2)
+        paragraph2.Inlines.AddRun(descriptionPart2)
         paragraph2.ListId = list.Id
         paragraph2.ListLevel = 3
 
