@@ -176,13 +176,13 @@ Public Class Form1
         Next
 
         Dim descriptionPar As Paragraph = section.Blocks.AddParagraph()
-        Dim descriptionRun As Object = descriptionPar.Inlines.AddRun("Position description")
+        Dim descriptionRun As Run = descriptionPar.Inlines.AddRun("Position description")
         descriptionRun.FontWeight = System.Windows.FontWeights.Bold
         descriptionPar.ListId = list.Id
         descriptionPar.ListLevel = 1
 
         Dim paragraph2 As Paragraph = section.Blocks.AddParagraph()
-        Dim origPart As Object = paragraph2.Inlines.AddRun(descriptionPart1)
+        Dim origPart As Run = paragraph2.Inlines.AddRun(descriptionPart1)
         ' The editor inserts at its own position, so it is moved to the end of the first run
         ' before the hyperlink goes in. The second part must be added after this insert; added
         ' earlier, it would land before the link.
