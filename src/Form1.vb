@@ -182,21 +182,21 @@ Public Class Form1
         descriptionPar.ListLevel = 1
 
         Dim paragraph2 As Paragraph = section.Blocks.AddParagraph()
-        Dim origPart As Run = paragraph2.Inlines.AddRun(descriptionPart1)
+        Dim descriptionPart1Run As Run = paragraph2.Inlines.AddRun(descriptionPart1)
         ' The editor inserts at its own position, so it is moved to the end of the first run
         ' before the hyperlink goes in. The second part must be added after this insert; added
         ' earlier, it would land before the link.
-        flowDocumentEditor.MoveToInlineEnd(origPart)
+        flowDocumentEditor.MoveToInlineEnd(descriptionPart1Run)
         flowDocumentEditor.InsertHyperlink("Sitefinity CMS", "http://www.sitefinity.com/", False, "Sitefinity official site")
         paragraph2.Inlines.AddRun(descriptionPart2)
         paragraph2.ListId = list.Id
         paragraph2.ListLevel = 3
 
-        Dim compSection = section.Blocks.AddParagraph()
-        Dim reqRun As Run = compSection.Inlines.AddRun("Competencies required")
+        Dim competenciesPar = section.Blocks.AddParagraph()
+        Dim reqRun As Run = competenciesPar.Inlines.AddRun("Competencies required")
         reqRun.FontWeight = System.Windows.FontWeights.Bold
-        compSection.ListId = list.Id
-        compSection.ListLevel = 2
+        competenciesPar.ListId = list.Id
+        competenciesPar.ListLevel = 2
 
         For i As Integer = 0 To competencies.Length - 1
             Dim p2 As Paragraph = section.Blocks.AddParagraph()
