@@ -121,15 +121,15 @@ Public Class Form1
         ' show the same number again.
         list.Levels(0).StartIndex = 1
         list.Levels(0).NumberingStyle = NumberingStyle.Decimal
-        list.Levels(0).NumberTextFormat = 1 & "."
+        list.Levels(0).NumberTextFormat = "1."
 
         list.Levels(1).StartIndex = 1
         list.Levels(1).NumberingStyle = NumberingStyle.Decimal
-        list.Levels(1).NumberTextFormat = 2 & "."
+        list.Levels(1).NumberTextFormat = "2."
 
         list.Levels(2).StartIndex = 1
         list.Levels(2).NumberingStyle = NumberingStyle.Decimal
-        list.Levels(2).NumberTextFormat = 3 & "."
+        list.Levels(2).NumberTextFormat = "3."
 
         ' Level 3 has no number and holds the description body. Its 48 indent matches level 4, so
         ' the body and the bullets line up.
